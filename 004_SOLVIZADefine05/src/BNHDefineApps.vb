@@ -75,7 +75,7 @@ Public Class BNHDefineApps
         BNHOther = 6
     End Enum
 
-    Private Declare Function ExitWindowsEx Lib "tuser32" (ByVal uFlags As Long, _
+    Private Declare Function ExitWindowsEx Lib "user32" (ByVal uFlags As Long, _
                                     ByVal dwReserved As Long) As Long
 
     Sub ExitWindows(ByVal nFlag As Integer)

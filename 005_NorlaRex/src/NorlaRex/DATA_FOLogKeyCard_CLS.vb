@@ -272,6 +272,13 @@ Public Class DATA_FOLogKeyCard_CLS : Inherits BNHBaseDataClass
         Return rFlag
 
     End Function
+    ''' <summary>
+    ''' Reads the reader's next row into this record; False at the end of the rows.
+    ''' </summary>
+    Public Overloads Function Load(ByRef Reader As OleDbDataReader, ByRef IsAccess As Boolean) As Boolean
+        If Not Reader.Read() Then Return False
+        Return FillFromOleDb(Reader, IsAccess)
+    End Function
     Public Overrides Function Load(ByRef IsAccess As Boolean) As Boolean
         Dim nStr As String
         Dim conn As OleDbConnection = Nothing
@@ -328,7 +335,7 @@ Public Class DATA_FOLogKeyCard_CLS : Inherits BNHBaseDataClass
     ''' </summary>
     Public Shared Function GetMaxID(ByRef DBW As SqlConnection) As Integer
         Dim mStr As String
-        mStr = "SELECT MAX(ID) FROM " & DATA_FOLogKeyCard_COLL.TableName & " "
+        mStr = "SELECT MAX(ID) FROM " & THqtMexx & " "
         Dim _Value = 0
         BNHBaseDataClass.GetMaxID(DBW, mStr, _Value)
         Return _Value

@@ -120,6 +120,7 @@ Public Class DATA_FOLogKeyCard_COLL : Inherits BNHBaseDataClass
         For Each itemID As Integer In IDs
             Dx = New DATA_FOLogKeyCard_CLS()
             Dx.ID = itemID
+            Dx.DBWork = DBWork
             LoadItem(Dx, prg)
         Next
         Return True
@@ -184,6 +185,7 @@ Public Class DATA_FOLogKeyCard_COLL : Inherits BNHBaseDataClass
         For Each itemID As Integer In IDs
             T = New DATA_FOLogKeyCard_CLS()
             T.ID = itemID
+            T.DBWork = DBWork
             LoadItem(T, prg)
         Next
         Return True

@@ -1,0 +1,8 @@
+Namespace NorlaRex
+''' <summary>
+''' The key-card log table that both key-card classes start on.
+''' </summary>
+Friend Module KeyCardTable
+    Friend Const THqtMexx As String = "DATA_FOLogKeyCard"
+End Module
+End Namespace
