@@ -20,6 +20,16 @@ Friend Module TestSupport
         Assert.True(PRIRELORDefineBaseFunction.OpenDatabase(db, Setting("HOTEL_DATABASE"), Setting("HOTEL_SERVER"), Setting("HOTEL_USER"), Setting("HOTEL_PASSWORD")))
         Return db
     End Function
+    Friend Sub Enter(ByVal f As Form, ByVal Name As String, ByVal Text As String)
+        f.Controls.Find(Name, True)(0).Text = Text
+    End Sub
+    Friend Sub Choose(ByVal f As Form, ByVal Name As String, ByVal ItemText As String)
+        Dim cb As ComboBox = f.Controls.Find(Name, True)(0)
+        cb.SelectedIndex = cb.FindStringExact(ItemText)
+    End Sub
+    Friend Sub Click(ByVal f As Form, ByVal Name As String)
+        CType(f.Controls.Find(Name, True)(0), Button).PerformClick()
+    End Sub
     Friend Function Scalar(ByVal db As SqlConnection, ByVal sSQL As String) As Object
         Return New SqlCommand(sSQL, db).ExecuteScalar()
     End Function
@@ -50,7 +60,7 @@ Friend Class DialogWatcher
                 Boxes.Add(f.Text & ": " & f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
                 f.DialogResult = Answer
             ElseIf OnForm IsNot Nothing Then
-                OnForm(f)
+                f.BeginInvoke(OnForm, f)
             End If
         Next
     End Sub
