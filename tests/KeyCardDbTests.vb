@@ -76,15 +76,14 @@ Public Class KeyCardDbTests
 
     <Fact>
     Public Sub ColSave_InsertsEveryRecord()
-        Dim before As Integer = DATA_FOLogKeyCard_CLS.GetMaxID(db)
+        Dim room As String = Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim col As New DATA_FOLogKeyCard_COLL()
-        Dim first As DATA_FOLogKeyCard_CLS = NewCard(DATA_FOLogKeyCard_CLS.LockStatus.CreateKey, "501")
-        Dim second As DATA_FOLogKeyCard_CLS = NewCard(DATA_FOLogKeyCard_CLS.LockStatus.CreateKey, "502")
+        Dim second As DATA_FOLogKeyCard_CLS = NewCard(DATA_FOLogKeyCard_CLS.LockStatus.CreateKey, room)
         second.ID = 1
-        col.Add(first)
+        col.Add(NewCard(DATA_FOLogKeyCard_CLS.LockStatus.CreateKey, room))
         col.Add(second)
         Assert.True(col.Save())
-        Assert.Equal(before + 2, DATA_FOLogKeyCard_CLS.GetMaxID(db))
+        Assert.Equal(2, Scalar(db, "SELECT COUNT(*) FROM DATA_FOLogKeyCard WHERE NoRoom = '" & room & "'"))
     End Sub
 
     <Fact>

@@ -69,7 +69,7 @@ Public Class Buf
                 If ex.Message.Contains(k.Split("|"c)(0)) Then n = CInt(k.Split("|"c)(1)) : Exit For
             Next
         End If
-        Err(n, 16, ex.Message)
+        Err(n, 16, Text.RegularExpressions.Regex.Replace(ex.Message, "^SQLite Error \d+: '(.*)'\.$", "$1"))
     End Sub
 
     ' Type codes: i int, l bigint, b bit, f float, d datetime, g uniqueidentifier, s nvarchar(4000), m nvarchar(max)
@@ -155,8 +155,8 @@ Public Class Rd
     End Function
 
     Function Param() As Prm
-        Dim p As New Prm With {.Name = Str(B())}, f = B(), t = B(), tl = 0, sc = 0, v As Byte() = Nothing
-        p.Out = (f And 1) <> 0 : p.Def = (f And 2) <> 0
+        Dim r As New Prm With {.Name = Str(B())}, f = B(), t = B(), tl = 0, sc = 0, v As Byte() = Nothing
+        r.Out = (f And 1) <> 0 : r.Def = (f And 2) <> 0
         Select Case t
             Case &H30, &H32 : v = Bytes(1)
             Case &H34 : v = Bytes(2)
@@ -183,16 +183,16 @@ Public Class Rd
             Case Else : Throw New SqlErr(8016, "Unsupported parameter type 0x" & t.ToString("X2"))
         End Select
         Select Case t
-            Case &H7F : p.Code = "l"c
-            Case &H26 : p.Code = If(tl = 8, "l"c, "i"c)
-            Case &H30, &H34, &H38 : p.Code = "i"c
-            Case &H32, &H68 : p.Code = "b"c
-            Case &H3B, &H3E, &H6D, &H3C, &H7A, &H6E, &H6A, &H6C : p.Code = "f"c
-            Case &H3A, &H3D, &H6F, &H28, &H2A, &H2B : p.Code = "d"c
-            Case &H24 : p.Code = "g"c
+            Case &H7F : r.Code = "l"c
+            Case &H26 : r.Code = If(tl = 8, "l"c, "i"c)
+            Case &H30, &H34, &H38 : r.Code = "i"c
+            Case &H32, &H68 : r.Code = "b"c
+            Case &H3B, &H3E, &H6D, &H3C, &H7A, &H6E, &H6A, &H6C : r.Code = "f"c
+            Case &H3A, &H3D, &H6F, &H28, &H2A, &H2B : r.Code = "d"c
+            Case &H24 : r.Code = "g"c
         End Select
-        If v IsNot Nothing Then p.Value = Decode(t, v, sc)
-        Return p
+        If v IsNot Nothing Then r.Value = Decode(t, v, sc)
+        Return r
     End Function
 
     Shared Function Decode(t As Integer, b As Byte(), sc As Integer) As Object
@@ -234,7 +234,7 @@ End Class
 
 ' One client connection.
 Public Class Session
-    Private C As TcpClient, N As NetworkStream, Db As SqliteConnection, Size As Integer = 4096, Tx As Long, InTx As Boolean
+    Private C As TcpClient, Net As NetworkStream, Sq As SqliteConnection, Size As Integer = 4096, Tx As Long, InTx As Boolean
 
     Sub New(c As TcpClient)
         Me.C = c
@@ -242,7 +242,7 @@ Public Class Session
 
     Sub Run()
         Try
-            C.NoDelay = True : N = C.GetStream()
+            C.NoDelay = True : Net = C.GetStream()
             Do
                 Dim typ = 0, st = 0, d = ReadMsg(typ, st), ok = True
                 If d Is Nothing Then Exit Do
@@ -253,7 +253,7 @@ Public Class Session
                     ok = Login(d, o)
                 ElseIf typ = 6 Then
                     o.Done(&HFD, &H20, 0, 0)
-                ElseIf Db Is Nothing Then
+                ElseIf Sq Is Nothing Then
                     Exit Do
                 Else
                     SyncLock Engine.Gate
@@ -266,7 +266,7 @@ Public Class Session
         Catch ex As Exception
             Console.Error.WriteLine("session: " & ex.Message)
         Finally
-            If Db IsNot Nothing Then Db.Dispose()
+            If Sq IsNot Nothing Then Sq.Dispose()
             C.Close()
         End Try
     End Sub
@@ -286,7 +286,7 @@ Public Class Session
     Function Fill(b As Byte()) As Boolean
         Dim o = 0
         While o < b.Length
-            Dim r = N.Read(b, o, b.Length - o)
+            Dim r = Net.Read(b, o, b.Length - o)
             If r <= 0 Then Return False
             o += r
         End While
@@ -299,7 +299,7 @@ Public Class Session
             Dim n = Math.Min(Size - 8, d.Length - p), last = p + n >= d.Length, pk(n + 7) As Byte
             pk(0) = 4 : pk(1) = If(last, 1, 0) : pk(2) = (n + 8) >> 8 : pk(3) = (n + 8) And 255 : pk(6) = id And 255
             Array.Copy(d, p, pk, 8, n)
-            N.Write(pk, 0, pk.Length)
+            Net.Write(pk, 0, pk.Length)
             p += n : id += 1
             If last Then Exit Do
         Loop
@@ -318,7 +318,7 @@ Public Class Session
         ElseIf db <> "" AndAlso Not db.Equals(Program.Database, StringComparison.OrdinalIgnoreCase) Then
             o.Err(4060, 11, "Cannot open database """ & db & """ requested by the login. The login failed.")
         Else
-            Db = Engine.OpenConn()
+            Sq = Engine.OpenConn()
             If ps < 512 OrElse ps > 32767 Then ps = 4096
             o.EnvS(1, Program.Database, "master")
             o.Env(7, {9, 4, &HD0, 0, &H34}, Buf.E)
@@ -339,7 +339,7 @@ Public Class Session
             If (st And &H18) <> 0 AndAlso InTx Then EndTx(False)    ' reset on pooled reuse
             Dim r As New Rd With {.D = d, .P = BitConverter.ToInt32(d, 0)}     ' skip ALL_HEADERS
             If typ = 1 Then
-                Dim x As New Ctx(Db, o, False)
+                Dim x As New Ctx(Sq, o, False)
                 Engine.RunBatch(x, Encoding.Unicode.GetString(d, r.P, d.Length - r.P))
                 x.Finish()
             ElseIf typ = 3 Then
@@ -364,7 +364,7 @@ Public Class Session
     End Sub
 
     Sub Begin(o As Buf)
-        Engine.Exec(Db, "BEGIN") : InTx = True : Tx += 1
+        Engine.Exec(Sq, "BEGIN") : InTx = True : Tx += 1
         o.Env(8, BitConverter.GetBytes(Tx), Buf.E)
     End Sub
 
@@ -372,10 +372,10 @@ Public Class Session
         If Not InTx Then Return
         InTx = False
         If commit Then
-            Engine.Exec(Db, "COMMIT")
+            Engine.Exec(Sq, "COMMIT")
         Else
             Try
-                Engine.Exec(Db, "ROLLBACK")
+                Engine.Exec(Sq, "ROLLBACK")
             Catch
             End Try
         End If
@@ -392,7 +392,7 @@ Public Class Session
             r.P += 1
             Dim more = If(r.P < r.D.Length, 1, 0)
             Try
-                Engine.RunRpc(New Ctx(Db, o, True), name, pid, ps)
+                Engine.RunRpc(New Ctx(Sq, o, True), name, pid, ps)
                 o.Done(&HFE, more, 0, 0)
             Catch ex As Exception
                 o.ErrEx(ex) : o.Done(&HFE, 2 Or more, 0, 0)
