@@ -396,7 +396,9 @@ CREATE PROCEDURE DMUC_CHKhachHang_InsertWithID
   @mvarIsRateNet bit
 AS
 BEGIN
+  SET IDENTITY_INSERT DMUC_CHKhachHang ON;
   INSERT INTO DMUC_CHKhachHang (ID, GeoCode, Ma, Ten, DiaChi, DiaChiText, GiamDoc, DienThoai, Fax, TaiKhoan, MaSoThue, KeToanTruong, NguoiGiaoDich, WebSite, Email, GhiChu, Store1, Store2, Store3, Store4, FlagType, NguoiDung, CapDo, TGTN, RateCode, AccCode, SalesID, IsPrintRate, IsRateNet) VALUES (@mvarID, @mvarGeoCode, @mvarMa, @mvarTen, @mvarDiaChi, @mvarDiaChiText, @mvarGiamDoc, @mvarDienThoai, @mvarFax, @mvarTaiKhoan, @mvarMaSoThue, @mvarKeToanTruong, @mvarNguoiGiaoDich, @mvarWebSite, @mvarEmail, @mvarGhiChu, @mvarStore1, @mvarStore2, @mvarStore3, @mvarStore4, @mvarFlagType, @mvarNguoiDung, @mvarCapDo, @mvarTGTN, @mvarRateCode, @mvarAccCode, @mvarSalesID, @mvarIsPrintRate, @mvarIsRateNet);
+  SET IDENTITY_INSERT DMUC_CHKhachHang OFF;
 END
 GO
 CREATE PROCEDURE DMUC_CHKhachHang_Update
