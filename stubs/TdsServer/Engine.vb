@@ -32,15 +32,8 @@ Public Module Engine
     Public Inv As CultureInfo = CultureInfo.InvariantCulture
     Const IC As RegexOptions = RegexOptions.IgnoreCase Or RegexOptions.Singleline
     Dim Rules As String() = {
-        "(\[dbo\]|\bdbo)\s*\.\s*", "",
-        "@@IDENTITY\b|\bSCOPE_IDENTITY\s*\(\s*\)", "last_insert_rowid()",
-        "@@ROWCOUNT\b", "changes()",
-        "\bISNULL\s*\(", "ifnull(",
-        "\bLEN\s*\(", "length(",
-        "\bWITH\s*\(\s*NOLOCK\s*\)", "",
-        "\+(?=\s*\x01)|(?<=\x02\s*)\+", "||",
-        "\bDEFAULT\s+(\w+\s*\(\s*\))", "DEFAULT ($1)",
-        "\b(NON)?CLUSTERED\s+", ""}
+        "\bSCOPE_IDENTITY\s*\(\s*\)", "last_insert_rowid()",
+        "\+(?=\s*\x01)|(?<=\x02\s*)\+", "||"}
 
     Sub Init(file As String, schema As String)
         Mem = file Is Nothing
@@ -73,7 +66,6 @@ Public Module Engine
         Dim c As New SqliteConnection(ConnStr)
         c.Open()
         c.CreateFunction(Of String)("getdate", Function() DateTime.Now.ToString(DF, Inv))
-        c.CreateFunction(Of String)("newid", Function() Guid.NewGuid().ToString())
         If Mem Then Exec(c, "PRAGMA read_uncommitted=1")
         Return c
     End Function
@@ -368,13 +360,6 @@ Public Module Engine
         If m.Success Then x.NoCount = m.Groups(1).Value.ToUpper() = "ON" : Return True
         If Regex.IsMatch(st, "^(SET|USE|PRINT)\b|^(BEGIN|END)$", IC) Then Return True
         If Regex.IsMatch(st, "^RETURN\b", IC) Then Return False
-        m = Regex.Match(st, "^DROP\s+PROC(?:EDURE)?\s+(?:IF\s+EXISTS\s+)?(?:\w+\.)?\[?(\w+)\]?", IC)
-        If m.Success Then
-            Procs.Remove(m.Groups(1).Value)
-            Exec(x.Conn, "delete from __procs where name=@n", New Dictionary(Of String, Object) From {{"n", m.Groups(1).Value}})
-            x.Done(0, 0, 0)
-            Return True
-        End If
         Dim sql = Translate(If(Regex.IsMatch(st, "^CREATE\s+TABLE\b", IC), CreateTable(st), st))
         Using c = Cmd(x.Conn, sql, x.Vars), rd = c.ExecuteReader()
             Dim cnt = If(x.NoCount, 0, &H10), k = Array.IndexOf({"INSERT", "DELETE", "UPDATE"}, Regex.Match(st, "^\w+").Value.ToUpperInvariant())
