@@ -35,22 +35,32 @@ Public Class DialogTests
     <Fact>
     Public Sub InputData_SavesEachEnteredRecord_AndAddsItToTheCollection()
         Dim col As New BLColKhachHang1 With {.DBWork = db}
-        Dim codes As String() = {CustomerDbTests.UniqueMa(), CustomerDbTests.UniqueMa()}
+        ' What each entry chooses (Nothing: left as the dialog shows it), then what it saves.
+        Dim kindChosen As String() = {Nothing, "Công ty", Nothing, Nothing}
+        Dim sourceChosen As String() = {"Đặt qua điện thoại", Nothing, "Đặt phòng trực tuyến", Nothing}
+        Dim kindSaved As Integer() = {0, 2, 2, 2}
+        Dim sourceSaved As Integer() = {2, 0, 3, 0}
+        Dim codes As String() = Enumerable.Range(0, 4).Select(Function(i) CustomerDbTests.UniqueMa()).ToArray()
         Using w As New DialogWatcher(OnForm:=Sub(f)
-                                                 Choose(f, "cboFlagType", "Công ty")
-                                                 For Each ma As String In codes
-                                                     Enter(f, "txtMa", ma)
-                                                     Enter(f, "txtTen", "Cty " & ma)
-                                                     Click(f, "cmdOk")
-                                                 Next
-                                                 Click(f, "cmdNone")
+                                                 Try
+                                                     For i As Integer = 0 To 3
+                                                         If kindChosen(i) IsNot Nothing Then Choose(f, "cboFlagType", kindChosen(i))
+                                                         If sourceChosen(i) IsNot Nothing Then Choose(f, "cboSalesID", sourceChosen(i))
+                                                         Enter(f, "txtMa", codes(i))
+                                                         Enter(f, "txtTen", "Cty " & codes(i))
+                                                         Click(f, "cmdOk")
+                                                     Next
+                                                 Finally
+                                                     Click(f, "cmdNone")
+                                                 End Try
                                              End Sub)
-            Assert.True(col.InputData(kinds, rates, Nothing))
+            Assert.True(col.InputData(kinds, rates, Lookup("DMUC_FOReservationSource")))
             Assert.Empty(w.Boxes)
         End Using
-        Assert.Equal(codes, col.Cast(Of BLKhachHang1).Select(Function(c) c.Ma).ToArray())
-        For Each c As BLKhachHang1 In col
-            Assert.Equal(1, Count("DMUC_CHKhachHang", "ID = " & c.ID & " AND Ma = '" & c.Ma & "' AND FlagType = 2"))
+        Dim saved As BLKhachHang1() = col.Cast(Of BLKhachHang1).ToArray()
+        Assert.Equal(codes, saved.Select(Function(c) c.Ma).ToArray())
+        For i As Integer = 0 To 3
+            Assert.Equal(1, Count("DMUC_CHKhachHang", "ID = " & saved(i).ID & " AND Ma = '" & codes(i) & "' AND FlagType = " & kindSaved(i) & " AND ResSource = " & sourceSaved(i)))
         Next
     End Sub
 

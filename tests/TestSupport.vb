@@ -37,7 +37,8 @@ End Module
 
 ''' <summary>
 ''' While it runs, answers each message box that opens with Answer and keeps its caption and
-''' text, and hands each other form that opens to OnForm once.
+''' text, and hands each other form that opens to OnForm once. An exception that nothing catches is
+''' kept the same way, where the program would show it in a dialog that nothing closes.
 ''' </summary>
 Friend Class DialogWatcher
     Implements IDisposable
@@ -51,6 +52,10 @@ Friend Class DialogWatcher
         Me.Answer = Answer
         Me.OnForm = OnForm
         mTimer.Start()
+        AddHandler Application.ThreadException, AddressOf Unhandled
+    End Sub
+    Private Sub Unhandled(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
+        Boxes.Add("Unhandled: " & e.Exception.Message)
     End Sub
     Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -66,5 +71,6 @@ Friend Class DialogWatcher
     End Sub
     Public Sub Dispose() Implements IDisposable.Dispose
         mTimer.Dispose()
+        RemoveHandler Application.ThreadException, AddressOf Unhandled
     End Sub
 End Class

@@ -133,7 +133,7 @@ Friend Class frmKhachHang1
             mvarObjCurrent.Title = mvarCol.Title
             mvarObjCurrent.TableName = mvarCol.TableName
             ' Carries the chosen flag type over, so consecutive entries keep it.
-            mvarObjCurrent.FlagType = cboFlagType.SelectedItem
+            If cboFlagType.SelectedItem IsNot Nothing Then mvarObjCurrent.FlagType = cboFlagType.SelectedItem
 
             ShowObject()
             ' ShowObject's text and index changes raise the handlers that switch OK on, so both
@@ -555,6 +555,7 @@ Friend Class frmKhachHang1
     Private Sub cboSalesID_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboSalesID.SelectedIndexChanged
         ' SalesID always follows the chosen source's Ma. txtSalesID is hidden and not read back,
         ' so this combo is its only input.
+        If cboSalesID.SelectedItem Is Nothing Then Exit Sub
         mvarObjCurrent.ResSource = cboSalesID.SelectedItem
         mvarObjCurrent.SalesID = mvarObjCurrent.ResSource.Ma.Trim
         cmdOk.Enabled = True
