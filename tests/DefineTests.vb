@@ -15,7 +15,10 @@ Public Class DefineTests
 
     <Fact>
     Public Sub ReadRegistryKeyLangauge_GivesTheValue_OrNothingWhenUnset()
-        Const KeyPath As String = "Software\ZennoLix\FOManagment\UILanguage"
+        ' The key is the first string that the method loads: ldstr (0x72) with a user-string token (0x70......).
+        Dim il As Byte() = GetType(BNHDefineApps).GetMethod("ReadRegistryKeyLangauge").GetMethodBody().GetILAsByteArray()
+        Dim at As Integer = Enumerable.Range(0, il.Length - 4).First(Function(i) il(i) = &H72 AndAlso il(i + 4) = &H70)
+        Dim KeyPath As String = GetType(BNHDefineApps).Module.ResolveString(BitConverter.ToInt32(il, at + 1))
         Registry.CurrentUser.DeleteSubKeyTree(KeyPath, False)
         Assert.Null(BNHDefineApps.ReadRegistryKeyLangauge())
         Using k As RegistryKey = Registry.CurrentUser.CreateSubKey(KeyPath)
