@@ -117,6 +117,7 @@ Public Class CustomerDbTests
         Dim firstID As Integer = c.ID
         Dim copy As BLKhachHang1 = c.Copy(False, True)
         Assert.NotEqual(firstID, copy.ID)
+        Assert.Equal(firstID, c.ID)
         Assert.Equal(2, Count("Ma = '" & c.Ma & "'"))
     End Sub
 

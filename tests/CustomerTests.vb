@@ -65,4 +65,17 @@ Public Class CustomerTests
         Assert.Equal(1, col.Count)
         Assert.Same(b, col.Item(0))
     End Sub
+
+    <Fact>
+    Public Sub ColDeleteWithTheAccessFlag_EmptiesTheCollection_HoweverKeyed()
+        Dim col As New BLColKhachHang1()
+        col.Add(Customer("A", "Alpha"))
+        col.Add(Customer("B", "Beta"))
+        col.Add(Customer("C", "Gamma"), True)
+        Using w As New DialogWatcher()
+            Assert.True(col.Delete(True))
+            Assert.Empty(w.Boxes)
+        End Using
+        Assert.Equal(0, col.Count)
+    End Sub
 End Class

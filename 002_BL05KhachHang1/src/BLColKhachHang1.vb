@@ -316,6 +316,7 @@ Public Class BLColKhachHang1
         ' which collection is filled.
         Dim mCol As New ArrayList
         Dim mObj As BLKhachHang1
+        Dim bAllRead As Boolean = True
         Try
             ' The procedure name is built from TableName. For example, "DMUC_CHKhachHang" gives
             ' "DMUC_CHKhachHang_Load_All".
@@ -344,10 +345,13 @@ Public Class BLColKhachHang1
             ' Loaded records are added to any that are already held; nothing is cleared first. A
             ' record whose key is already present is reported and skipped.
             For Each mRow In mCol
-                ' The result of GetObject is not checked. After an error message, the record in
-                ' mObj is still passed to Add.
-                GetObject(mObj, mRow)
-                Add(mObj)
+                ' After GetObject's error message the half-filled record is left out, the other
+                ' rows still load, and the result is False.
+                If GetObject(mObj, mRow) Then
+                    Add(mObj)
+                Else
+                    bAllRead = False
+                End If
                 If Not (prg Is Nothing) Then
                     prg.Value += 1
                 End If
@@ -355,7 +359,7 @@ Public Class BLColKhachHang1
             Next
             If Not (prg Is Nothing) Then prg.Value = 0
             mCmd = Nothing
-            Return True
+            Return bAllRead
 
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -370,6 +374,7 @@ Public Class BLColKhachHang1
         Dim mRd As SqlClient.SqlDataReader
         Dim mCol As New ArrayList
         Dim mObj As BLKhachHang1
+        Dim bAllRead As Boolean = True
         Try
             SQLString = "" & TableName & "_Load_ByMa"
             mCmd.CommandText = SQLString
@@ -389,8 +394,11 @@ Public Class BLColKhachHang1
                 prg.Value = 0
             End If
             For Each mRow In mCol
-                GetObject(mObj, mRow)
-                Add(mObj)
+                If GetObject(mObj, mRow) Then
+                    Add(mObj)
+                Else
+                    bAllRead = False
+                End If
                 If Not (prg Is Nothing) Then
                     prg.Value += 1
                 End If
@@ -398,7 +406,7 @@ Public Class BLColKhachHang1
             Next
             If Not (prg Is Nothing) Then prg.Value = 0
             mCmd = Nothing
-            Return True
+            Return bAllRead
 
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -413,6 +421,7 @@ Public Class BLColKhachHang1
         Dim mRd As SqlClient.SqlDataReader
         Dim mCol As New ArrayList
         Dim mObj As BLKhachHang1
+        Dim bAllRead As Boolean = True
         Try
             SQLString = "" & TableName & "_Load_LikeMa"
             mCmd.CommandText = SQLString
@@ -432,8 +441,11 @@ Public Class BLColKhachHang1
                 prg.Value = 0
             End If
             For Each mRow In mCol
-                GetObject(mObj, mRow)
-                Add(mObj)
+                If GetObject(mObj, mRow) Then
+                    Add(mObj)
+                Else
+                    bAllRead = False
+                End If
                 If Not (prg Is Nothing) Then
                     prg.Value += 1
                 End If
@@ -441,7 +453,7 @@ Public Class BLColKhachHang1
             Next
             If Not (prg Is Nothing) Then prg.Value = 0
             mCmd = Nothing
-            Return True
+            Return bAllRead
 
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -535,11 +547,10 @@ Public Class BLColKhachHang1
         Return mCol.Values.GetEnumerator
     End Function
     ''' <summary>
-    ''' Removes by the record's Count, which matches only entries added through Add(mObj) without a
-    ''' key.
+    ''' Removes the record itself, under whatever key it was added.
     ''' </summary>
     Public Sub Remove(ByRef mObj As BLKhachHang1)
-        mCol.Remove(mObj.Count)
+        If mCol.ContainsValue(mObj) Then mCol.RemoveAt(mCol.IndexOfValue(mObj))
     End Sub
     Public Sub Remove(ByRef Key As Object)
         Try
@@ -628,6 +639,7 @@ Public Class BLColKhachHang1
         For Each mObj In mCol.Values
             mObj.ShowToListView(Lv)
         Next
+        Return True
     End Function
     Public Function ShowToComboBox(ByRef cbShow As System.Windows.Forms.ComboBox) As Boolean
         Try
@@ -710,7 +722,7 @@ Public Class BLColKhachHang1
     End Function
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Try
-            For Each mObj As BLKhachHang1 In Me
+            For Each mObj As BLKhachHang1 In New ArrayList(mCol.Values)
                 mObj.Delete(IsAccess)
                 Remove(mObj)
             Next
@@ -729,6 +741,7 @@ Public Class BLColKhachHang1
         Dim mRd As SqlClient.SqlDataReader
         Dim mCol As New ArrayList
         Dim mObj As BLKhachHang1
+        Dim bAllRead As Boolean = True
         Try
             SQLString = "" & TableName & "_Load_ByFlagType"
             mCmd.CommandText = SQLString
@@ -748,8 +761,11 @@ Public Class BLColKhachHang1
                 prg.Value = 0
             End If
             For Each mRow In mCol
-                GetObject(mObj, mRow)
-                Add(mObj)
+                If GetObject(mObj, mRow) Then
+                    Add(mObj)
+                Else
+                    bAllRead = False
+                End If
                 If Not (prg Is Nothing) Then
                     prg.Value += 1
                 End If
@@ -757,7 +773,7 @@ Public Class BLColKhachHang1
             Next
             If Not (prg Is Nothing) Then prg.Value = 0
             mCmd = Nothing
-            Return True
+            Return bAllRead
 
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -771,6 +787,7 @@ Public Class BLColKhachHang1
         Dim mRd As SqlClient.SqlDataReader
         Dim mCol As New ArrayList
         Dim mObj As BLKhachHang1
+        Dim bAllRead As Boolean = True
         Try
             ' This procedure name is fixed and does not follow TableName, unlike the other loads.
             ' Its rows must have the wider GetObject2 layout.
@@ -792,8 +809,11 @@ Public Class BLColKhachHang1
                 prg.Value = 0
             End If
             For Each mRow In mCol
-                GetObject2(mObj, mRow)
-                Add(mObj)
+                If GetObject2(mObj, mRow) Then
+                    Add(mObj)
+                Else
+                    bAllRead = False
+                End If
                 If Not (prg Is Nothing) Then
                     prg.Value += 1
                 End If
@@ -801,7 +821,7 @@ Public Class BLColKhachHang1
             Next
             If Not (prg Is Nothing) Then prg.Value = 0
             mCmd = Nothing
-            Return True
+            Return bAllRead
 
         Catch Exp As Exception
             MessageBox.Show(Exp.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)

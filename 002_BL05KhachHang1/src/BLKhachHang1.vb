@@ -1284,7 +1284,9 @@ Public Class BLKhachHang1
         'Copy Object
         Try
             Copy = New BLKhachHang1()
-            Copy = Me
+            ' A field-by-field clone that keeps the creation number the new instance was given.
+            Copy = CType(MemberwiseClone(), BLKhachHang1)
+            Copy.mvarCountMe = mintCount
             Copy.ID = 0
             ' Saving happens only when IsSave is set. IsAccess then picks the OleDb path over
             ' SqlClient, and the cleared ID sends either path down its insert branch.

@@ -255,7 +255,7 @@ Friend Class frmKhachHang1
             If Not mvarColSales Is Nothing Then
                 mvarColSales.ShowToComboBox(cboSalesID)
             End If
-
+            Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, mObject.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -390,11 +390,11 @@ Friend Class frmKhachHang1
 
             End With
 
-            ' Only a record that already had a sales source (ID above zero) gets this prompt. Yes
-            ' moves every booking with Status 0 or 1 from the old source to the current one. This
-            ' runs inside TakeObject, so it happens before Save and also in edit mode, where
-            ' nothing is saved here.
-            If mvarObjCurrent.OldResSource.ID > 0 Then
+            ' Only a record that already had a sales source (ID above zero) and now has another
+            ' one gets this prompt. Yes moves every booking with Status 0 or 1 from the old source
+            ' to the current one. This runs inside TakeObject, so it happens before Save and also
+            ' in edit mode, where nothing is saved here.
+            If mvarObjCurrent.OldResSource.ID > 0 And mvarObjCurrent.ResSource.ID <> mvarObjCurrent.OldResSource.ID Then
                 If MessageBox.Show("Sales ID has changed!" & vbCrLf & vbCrLf & _
                 "Do you want apply new Sales ID: " & mvarObjCurrent.ResSource.Ten & vbCrLf & "for all booking of: " & mvarObjCurrent.OldResSource.Ten, _
                 mConts.sTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
