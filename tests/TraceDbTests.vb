@@ -15,7 +15,7 @@ Public Class TraceDbTests
     End Function
 
     <Fact>
-    Public Sub CreateNewTrace_WritesTheRowWithActionNameAndServerTime()
+    Public Sub CreateNewTrace_WritesTheRowWithActionNameAndServerTime_OrGivesFalse()
         Dim objectID As Integer = rnd.Next(1, 900000)
         Assert.True(BSTraceInHouse.CreateNewTrace(db, objectID, BSTraceInHouse.TypeActionCode.ChangeRate, "admin", "100", "120", NewDate:=#12/24/2026#))
         Dim cmd As New SqlCommand("SELECT ActionName, TGTN, NewDate, OldString FROM DATA_FOTraceInHouse WHERE ObjectID = @id", db)
@@ -26,6 +26,10 @@ Public Class TraceDbTests
             Assert.InRange(CDate(r(1)), Now.AddMinutes(-1), Now.AddMinutes(1))
             Assert.Equal(#12/24/2026#, r(2))
             Assert.Equal("100", r(3))
+        End Using
+        Using w As New DialogWatcher()
+            Assert.False(BSTraceInHouse.CreateNewTrace(New SqlConnection(), objectID, BSTraceInHouse.TypeActionCode.ChangeRate, "admin"))
+            Assert.Empty(w.Boxes)
         End Using
     End Sub
 
@@ -76,6 +80,7 @@ Public Class TraceDbTests
         t.Save()
         Dim firstID As Long = t.ID
         Assert.NotEqual(firstID, t.Copy(False, True).ID)
+        Assert.Equal(firstID, t.ID)
         Assert.Equal(2, Count("ObjectID = " & t.ObjectID))
     End Sub
 

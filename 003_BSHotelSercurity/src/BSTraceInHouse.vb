@@ -518,18 +518,19 @@ Public Class BSTraceInHouse
                 mvarNewInteger = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 mvarOldDouble = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
                 mvarNewDouble = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
-                mvarOldDate = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
-                mvarNewDate = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
+                mvarOldDate = IIf(myReader.IsDBNull(9), #12/30/1899#, myReader.GetValue(9))
+                mvarNewDate = IIf(myReader.IsDBNull(10), #12/30/1899#, myReader.GetValue(10))
                 mvarOldString = IIf(myReader.IsDBNull(11), "", myReader.GetValue(11))
                 mvarNewString = IIf(myReader.IsDBNull(12), "", myReader.GetValue(12))
                 mvarUserName = IIf(myReader.IsDBNull(13), "", myReader.GetValue(13))
-                mvarTGTN = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
+                mvarTGTN = IIf(myReader.IsDBNull(14), #12/30/1899#, myReader.GetValue(14))
             End If
             ' The reader is closed here so the connection can run the next command, because a
             ' connection allows only one open reader.
             myReader.Close()
             GetObject = True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
@@ -550,23 +551,24 @@ Public Class BSTraceInHouse
                 mvarNewInteger = IIf(myReader.IsDBNull(6), 0, myReader.GetValue(6))
                 mvarOldDouble = IIf(myReader.IsDBNull(7), 0, myReader.GetValue(7))
                 mvarNewDouble = IIf(myReader.IsDBNull(8), 0, myReader.GetValue(8))
-                mvarOldDate = IIf(myReader.IsDBNull(9), 0, myReader.GetValue(9))
-                mvarNewDate = IIf(myReader.IsDBNull(10), 0, myReader.GetValue(10))
+                mvarOldDate = IIf(myReader.IsDBNull(9), #12/30/1899#, myReader.GetValue(9))
+                mvarNewDate = IIf(myReader.IsDBNull(10), #12/30/1899#, myReader.GetValue(10))
                 mvarOldString = IIf(myReader.IsDBNull(11), "", myReader.GetValue(11))
                 mvarNewString = IIf(myReader.IsDBNull(12), "", myReader.GetValue(12))
                 mvarUserName = IIf(myReader.IsDBNull(13), "", myReader.GetValue(13))
-                mvarTGTN = IIf(myReader.IsDBNull(14), 0, myReader.GetValue(14))
+                mvarTGTN = IIf(myReader.IsDBNull(14), #12/30/1899#, myReader.GetValue(14))
             End If
             ' Closing the reader frees DBWork for the following command.
             myReader.Close()
             GetObject = True
         Catch ex As Exception
+            myReader.Close()
             MessageBox.Show(ex.Message.ToString, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Function
     ''' <summary>
-    ''' ID must be set before calling. Load returns True even when no row matched, because the
-    ''' result of GetObject is ignored.
+    ''' ID must be set before calling. Load returns True even when no row matched; a row that can't
+    ''' be read gives False.
     ''' </summary>
     Public Overrides Function Load() As Boolean
         Dim myCommand As New SqlCommand
@@ -579,7 +581,7 @@ Public Class BSTraceInHouse
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As SqlDataReader
             myReader = myCommand.ExecuteReader
-            GetObject(myReader)
+            If Not GetObject(myReader) Then Exit Function
             myReader = Nothing
             myCommand = Nothing
             Load = True
@@ -601,7 +603,7 @@ Public Class BSTraceInHouse
             myCommand.CommandType = CommandType.StoredProcedure
             Dim myReader As OleDb.OleDbDataReader
             myReader = myCommand.ExecuteReader
-            GetObject(myReader, True)
+            If Not GetObject(myReader, True) Then Exit Function
             myReader = Nothing
             myCommand = Nothing
             Load = True
@@ -662,7 +664,7 @@ Public Class BSTraceInHouse
             Save = True
         Catch ex As Exception
             ' Failures are rolled back with no message. Callers only see Save return False.
-            TranLog.Rollback()
+            If Not TranLog Is Nothing Then TranLog.Rollback()
             Save = False
         End Try
         myCommand = Nothing
@@ -750,7 +752,9 @@ Public Class BSTraceInHouse
     Public Function Copy(Optional ByVal IsAccess As Boolean = False, Optional ByVal IsSave As Boolean = False) As BSTraceInHouse
         Try
             Copy = New BSTraceInHouse
-            Copy = Me
+            ' A field-by-field clone that keeps the ordinal the new instance was given.
+            Copy = CType(MemberwiseClone(), BSTraceInHouse)
+            Copy.mvarCountMe = mvarCount
             Copy.ID = 0
             If IsSave Then
                 If Not IsAccess Then
@@ -887,7 +891,7 @@ Public Class BSTraceInHouse
             MyTrace.OldInteger = OldInteger
             ' Save reads the server time again on its own, so the TGTN stored is the one taken at
             ' save time.
-            MyTrace.Save()
+            If Not MyTrace.Save() Then Return False
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Create Tracer", MessageBoxButtons.OK, MessageBoxIcon.Error)
