@@ -33,6 +33,12 @@ Public Class CustomerDbTests
             Assert.StartsWith("Login Database Error: ", Assert.Single(w.Boxes))
         End Using
         Assert.NotEqual(ConnectionState.Open, other.State)
+        Dim sError As String = ""
+        Using w As New DialogWatcher()
+            Assert.False(PRIRELORDefineBaseFunction.OpenDatabase(other, Setting("HOTEL_DATABASE"), Setting("HOTEL_SERVER"), Setting("HOTEL_USER"), "wrong", sError))
+            Assert.Equal("Login Database Error: " & sError, Assert.Single(w.Boxes))
+        End Using
+        Assert.NotEqual("", sError)
     End Sub
 
     <Fact>

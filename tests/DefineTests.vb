@@ -14,6 +14,13 @@ Public Class DefineTests
     End Sub
 
     <Fact>
+    Public Sub DateFormats_PutTheMonthInItsPlace_AndCustomerKindsDiffer()
+        Dim d As New Date(2026, 12, 24, 10, 5, 0)
+        Assert.Equal({"12/24/2026", "24/12/2026"}, {d.ToString(BNHDefineApps.FORMAT_DATE, Globalization.CultureInfo.InvariantCulture), d.ToString(BNHDefineApps.FORMAT_DATE_VN, Globalization.CultureInfo.InvariantCulture)})
+        Assert.NotEqual(BNHDefineApps.TypePhanLoaiKhachHang.BNHCompany, BNHDefineApps.TypePhanLoaiKhachHang.BNHOther)
+    End Sub
+
+    <Fact>
     Public Sub ReadRegistryKeyLangauge_GivesTheValue_OrNothingWhenUnset()
         ' The key is the first string that the method loads: ldstr (0x72) with a user-string token (0x70......).
         Dim il As Byte() = GetType(BNHDefineApps).GetMethod("ReadRegistryKeyLangauge").GetMethodBody().GetILAsByteArray()

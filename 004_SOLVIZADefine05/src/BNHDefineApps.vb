@@ -5,8 +5,8 @@ Public Class BNHDefineApps
     Public Const BNH_ROOT_TREEVIEW As String = "BNHROOTTREE"
     Public Const ADD_NEW_ITEM As String = "BNH_ADDNEW"
 
-    Public Const FORMAT_DATE As String = "mm/dd/yyyy"
-    Public Const FORMAT_DATE_VN As String = "dd/mm/yyyy"
+    Public Const FORMAT_DATE As String = "MM/dd/yyyy"
+    Public Const FORMAT_DATE_VN As String = "dd/MM/yyyy"
     Public Const FORMAT_DATE_TIME As String = "ddMMMyyyy hh:mm"
     ''' <summary>
     ''' This always shows two decimals, so 1234 gives "1,234.00". The VN form shows none, so 1234.4
@@ -72,7 +72,7 @@ Public Class BNHDefineApps
         BNHWalkIn = 4
         BNHAgent = 5
         BNHCompany = 6
-        BNHOther = 6
+        BNHOther = 7
     End Enum
 
     Private Declare Function ExitWindowsEx Lib "user32" (ByVal uFlags As Long, _
@@ -93,6 +93,7 @@ Public Class BNHDefineApps
             Dim hklm As RegistryKey = Registry.CurrentUser
             hklm = hklm.OpenSubKey("Software\\ZennoLix\\FOManagment\\UILanguage")
             Dim value As Object = hklm.GetValue("UILanguage")
+            hklm.Close()
             Return value.ToString
         Catch
             Return Nothing

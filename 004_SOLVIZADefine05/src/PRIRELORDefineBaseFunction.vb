@@ -57,6 +57,7 @@ Public Class PRIRELORDefineBaseFunction
             DBW.Open()
             Return True
         Catch ex As Exception
+            sRetError = ex.Message
             MessageBox.Show(ex.Message, "Login Database Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
