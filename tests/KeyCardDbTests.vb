@@ -32,6 +32,20 @@ Public Class KeyCardDbTests
     End Sub
 
     <Fact>
+    Public Sub Copy_WithIsSave_WritesTheWholeRecordAgain()
+        Dim room As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim card As DATA_FOLogKeyCard_CLS = NewCard(DATA_FOLogKeyCard_CLS.LockStatus.CheckOutKey, room)
+        card.IsCopyKey = 1
+        card.Copy(False, True)
+        Dim cmd As New SqlCommand("SELECT ParentID, GuestName, PassRoom, IsCopyKey FROM DATA_FOLogKeyCard WHERE NoRoom = @room", db)
+        cmd.Parameters.AddWithValue("@room", room)
+        Using r As SqlDataReader = cmd.ExecuteReader()
+            Assert.True(r.Read())
+            Assert.Equal({"2", "Nguyễn An", "1234", "1"}, {CStr(r(0)), CStr(r(1)), CStr(r(2)), CStr(r(3))})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Delete_RemovesTheRow_AndDeleteByParentEveryRowOfTheParent()
         Dim card As New DATA_FOLogKeyCard_CLS With {.DBWork = db, .ID = SaveCard(DATA_FOLogKeyCard_CLS.LockStatus.CreateKey, "102")}
         Assert.True(card.Delete())

@@ -57,9 +57,9 @@ Module CardReaderNative
     Declare Function AHex Lib "proRFL.DLL" Alias "a_hex" (ByVal CardAsc As String, ByVal CardID As String, _
                                                              ByVal AMountOfAsc As Integer) As Integer
 
-    Declare Function GetCardTypeByCardDataStr Lib "proRFL.DLL" Alias "GetCardTypeByCardDataStr" (ByVal CardNr As StringBuilder, ByVal CardType As String) As Integer
+    Declare Function GetCardTypeByCardDataStr Lib "proRFL.DLL" Alias "GetCardTypeByCardDataStr" (ByVal CardNr As StringBuilder, ByVal CardType As StringBuilder) As Integer
 
-    Declare Function GetGuestLockNoByCardDataStr Lib "proRFL.DLL" Alias "GetGuestLockNoByCardDataStr" (ByVal CardType As Integer, ByVal CardNr As StringBuilder, ByVal LockNo As String) As Integer
+    Declare Function GetGuestLockNoByCardDataStr Lib "proRFL.DLL" Alias "GetGuestLockNoByCardDataStr" (ByVal CardType As Integer, ByVal CardNr As StringBuilder, ByVal LockNo As StringBuilder) As Integer
 
     Declare Function GetGuestETimeByCardDataStr Lib "proRFL.DLL" Alias "GetGuestETimeByCardDataStr" (ByVal CardType As Integer, ByVal CardNr As StringBuilder, ByVal ETime As StringBuilder) As Integer
 

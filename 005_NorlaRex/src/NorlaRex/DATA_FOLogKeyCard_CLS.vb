@@ -384,6 +384,21 @@ Public Class DATA_FOLogKeyCard_CLS : Inherits BNHBaseDataClass
         Copy.CapDo = CapDo
         Copy.NguoiDung = NguoiDung
         Copy.Note = Note
+        Copy.Parent = Parent
+        Copy.ValidUntil = ValidUntil
+        Copy.UserName = UserName
+        Copy.GuestName = GuestName
+        Copy.IsCopyKey = IsCopyKey
+        Copy.RoomPass = RoomPass
+        Copy.DBWork = DBWork
+        Copy.ACCWork = ACCWork
+        If IsSave Then
+            If Not IsAccess Then
+                Copy.Save()
+            Else
+                Copy.Save(True)
+            End If
+        End If
 
     End Function
     ''' <summary>
