@@ -3,8 +3,8 @@ Imports System.Data.OleDb
 ''' <summary>
 ''' Base of the data classes: the table whose procedures and SQL a class uses, the SQL Server
 ''' connection (DBWork), the offline Access connection (ACCWork) and the Load, Save and Delete
-''' overloads the classes override. The key-card classes reach the same members under the names
-''' TDbl, nClass and mClass, and open their readers and commands through the helpers below.
+''' overloads the classes override. The key-card classes set their table through InitClass, and
+''' open their readers and commands through the helpers below.
 ''' </summary>
 Public Class BNHBaseDataClass
     Private mvarInitialise As Boolean
@@ -33,34 +33,26 @@ Public Class BNHBaseDataClass
         Return False
     End Function
 
-#Region "Key-card names"
-    Protected ReadOnly Property TDbl() As String
-        Get
-            Return TableName
-        End Get
-    End Property
+#Region "Reader and command helpers"
     ''' <summary>
-    ''' True once the object was set up on its table through nClass or mClass.
+    ''' True once the object was set up on its table through InitClass.
     ''' </summary>
     Protected ReadOnly Property Initialise() As Boolean
         Get
             Return mvarInitialise
         End Get
     End Property
-    Protected Sub mClass(ByVal Table As String)
+    Protected Sub InitClass(ByVal Table As String)
         TableName = Table
         mvarInitialise = True
     End Sub
-    Protected Sub nClass(ByVal Table As String)
-        mClass(Table)
-    End Sub
     ''' <summary>
-    ''' The SqlClient source is DBWork; with the second argument, the OleDb source ACCWork.
+    ''' The SqlClient source is DBWork; with IsAccess, the OleDb source ACCWork.
     ''' </summary>
     Protected Sub InitDBSource(ByRef Source As Object)
         Source = DBWork
     End Sub
-    Protected Sub InitDBSource(ByRef Source As Object, ByRef m As Object)
+    Protected Sub InitDBSource(ByRef Source As Object, ByVal IsAccess As Boolean)
         Source = ACCWork
     End Sub
     ''' <summary>
@@ -112,7 +104,7 @@ Public Class BNHBaseDataClass
     ''' <summary>
     ''' A column's value, with DBNull given as Nothing, which reads as 0, "" or the empty date.
     ''' </summary>
-    Protected Shared Function AttDbl(ByVal Value As Object) As Object
+    Protected Shared Function ColumnValue(ByVal Value As Object) As Object
         If IsDBNull(Value) Then Return Nothing
         Return Value
     End Function

@@ -212,7 +212,7 @@ Public Class DATA_FOLogKeyCard_CLS : Inherits BNHBaseDataClass
     ''' Reads by column position, so the order must match the SELECT in Load(IsAccess). Positions 0
     ''' (ID) through 6 (TGDI) are read, 7 and 8 are skipped, and 9 is Log, which becomes Note.
     ''' </summary>
-    Private Function FillFromOleDb(ByRef Dr As OleDbDataReader, ByRef o As Boolean) As Boolean
+    Private Function FillFromOleDb(ByRef Dr As OleDbDataReader, ByRef IsAccess As Boolean) As Boolean
         With Me
             .ID = Dr(0)
             .Parent = Dr(1)
@@ -231,15 +231,15 @@ Public Class DATA_FOLogKeyCard_CLS : Inherits BNHBaseDataClass
     ''' Reads by column name, so the SELECT in Load() can list extra columns or reorder them without
     ''' affecting this.
     ''' </summary>
-    Private Function FillFromSql(ByRef Q As SqlDataReader) As Boolean
+    Private Function FillFromSql(ByRef Reader As SqlDataReader) As Boolean
         With Me
-            .ID = AttDbl(Q("ID"))
-            .Parent = AttDbl(Q("ParentID"))
-            .InHouse = AttDbl(Q("InHouse"))
-            .CardNo = AttDbl(Q("CardNo"))
-            .SoPhong = AttDbl(Q("NoRoom"))
-            .DateIn = AttDbl(Q("TGDEN"))
-            .DateOut = AttDbl(Q("TGDI"))
+            .ID = ColumnValue(Reader("ID"))
+            .Parent = ColumnValue(Reader("ParentID"))
+            .InHouse = ColumnValue(Reader("InHouse"))
+            .CardNo = ColumnValue(Reader("CardNo"))
+            .SoPhong = ColumnValue(Reader("NoRoom"))
+            .DateIn = ColumnValue(Reader("TGDEN"))
+            .DateOut = ColumnValue(Reader("TGDI"))
             .NguoiDung = New BSNguoiDung()
         End With
         Return True
@@ -258,7 +258,7 @@ Public Class DATA_FOLogKeyCard_CLS : Inherits BNHBaseDataClass
     Public Overrides Function Load() As Boolean
         Dim mStr As String
         mStr = "SELECT [ID],[ParentID], [InHouse], [CardNo], [NoRoom], [TGDEN], [TGDI], [Session], [Level1], [Log], [GuestName] "
-        mStr += " FROM " & TDbl & " "
+        mStr += " FROM " & TableName & " "
         mStr += " WHERE [ID] = " & ID
         Dim DBX As Object = Nothing
         Dim Reader As SqlDataReader = Nothing
@@ -287,13 +287,12 @@ Public Class DATA_FOLogKeyCard_CLS : Inherits BNHBaseDataClass
         End If
         ' FillFromOleDb relies on the column order written here.
         nStr = "sELECT [ID],[ParentID], [InHouse], [CardNo], [NoRoom], [TGDEN], [TGDI], [Session], [Level1], [Log] "
-        nStr += " FROM " & TDbl & " "
+        nStr += " FROM " & TableName & " "
         nStr += " WHERE [ID]=" & ID
-        Dim m = 0
         Dim DBA As Object = Nothing
         Dim Reader As OleDbDataReader = Nothing
         Dim rFlag As Boolean = False
-        InitDBSource(DBA, m)
+        InitDBSource(DBA, IsAccess)
         BuildReader(DBA, nStr, Reader, conn)
         If Not Reader Is Nothing Then
             If Reader.Read() Then rFlag = FillFromOleDb(Reader, IsAccess)
@@ -309,7 +308,7 @@ Public Class DATA_FOLogKeyCard_CLS : Inherits BNHBaseDataClass
         Dim mStr As String
         Dim hasError As Boolean = False
         Dim DBX As Object = Nothing
-        mStr = "INSERT INTO " & TDbl & " "
+        mStr = "INSERT INTO " & TableName & " "
         mStr += "([ParentID] ,[InHouse], [CardNo], [NoRoom], [TGDEN], [TGDI], [Log],[GuestName],[IsCopyKey],[PassRoom]) "
         ' Dates go in as month/day/year with a 24-hour clock and seconds, so the server must read
         ' that order. Only Note carries the N prefix for a Unicode literal.
@@ -335,7 +334,7 @@ Public Class DATA_FOLogKeyCard_CLS : Inherits BNHBaseDataClass
     ''' </summary>
     Public Shared Function GetMaxID(ByRef DBW As SqlConnection) As Integer
         Dim mStr As String
-        mStr = "SELECT MAX(ID) FROM " & THqtMexx & " "
+        mStr = "SELECT MAX(ID) FROM " & KEY_CARD_LOG_TABLE & " "
         Dim _Value = 0
         BNHBaseDataClass.GetMaxID(DBW, mStr, _Value)
         Return _Value
@@ -350,10 +349,9 @@ Public Class DATA_FOLogKeyCard_CLS : Inherits BNHBaseDataClass
         If IsAccess = False Then
             Return False
         End If
-        Dim m = 0
         Dim DBA As Object = Nothing
-        InitDBSource(DBA, m)
-        mStr = "INSERT INTO " & TDbl & " "
+        InitDBSource(DBA, IsAccess)
+        mStr = "INSERT INTO " & TableName & " "
         mStr += "([ParentID] ,[InHouse], [CardNo], [NoRoom], [TGDEN], [TGDI], [Log],[GuestName],[IsCopyKey],[PassRoom])"
         mStr += "VALUES (" & Parent & ", " & InHouse & "," & CardNo & ", '" & SqlText(SoPhong) & "','" & DateIn.ToString("MM/dd/yyyy HH:mm:ss") & "' ,'" & DateOut.ToString("MM/dd/yyyy HH:mm:ss") & "',N'" & SqlText(Note) & "','" & SqlText(GuestName) & "'," & IsCopyKey & ",'" & SqlText(RoomPass) & "')"
         DBCommand(DBA, mStr)
@@ -365,10 +363,10 @@ Public Class DATA_FOLogKeyCard_CLS : Inherits BNHBaseDataClass
     ''' Nhóm hàm tạo - Copy - Delete
     ''' </summary>
     Public Sub New()
-        nClass(THqtMexx)
+        InitClass(KEY_CARD_LOG_TABLE)
     End Sub
     Public Sub New(ByVal Table As String)
-        mClass(Table)
+        InitClass(Table)
     End Sub
     ''' <summary>
     ''' Tạo một bản sao của mFO
@@ -407,7 +405,7 @@ Public Class DATA_FOLogKeyCard_CLS : Inherits BNHBaseDataClass
     Public Overrides Function Delete() As Boolean
         Dim hasError As Boolean = False
         Dim DBX As Object = Nothing
-        Dim mStr As String = "DELETE FROM " & TDbl & " WHERE [ID]=" & ID
+        Dim mStr As String = "DELETE FROM " & TableName & " WHERE [ID]=" & ID
         InitDBSource(DBX)
         Try
             DBCommand(DBX, mStr)
@@ -426,10 +424,9 @@ Public Class DATA_FOLogKeyCard_CLS : Inherits BNHBaseDataClass
     End Function
     Public Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         If IsAccess = False Then Return False
-        Dim mStr As String = "DELETE  FROM " & TDbl & " WHERE [ID]=" & ID
+        Dim mStr As String = "DELETE  FROM " & TableName & " WHERE [ID]=" & ID
         Dim DBA As Object = Nothing
-        Dim m = 0
-        InitDBSource(DBA, m)
+        InitDBSource(DBA, IsAccess)
         DBCommand(DBA, mStr)
         CloseDBSource(DBA)
         Return True
@@ -439,19 +436,18 @@ Public Class DATA_FOLogKeyCard_CLS : Inherits BNHBaseDataClass
     ''' rows holding 2 are removed.
     ''' </summary>
     Public Function DeleteByParent() As Boolean
-        Dim ReVal As Boolean = False
+        Dim hasError As Boolean = False
         Dim DBX As Object = Nothing
-        Dim mStr As String = " DELETE FROM " & TDbl & " WHERE [ParentID] = " & Parent
+        Dim mStr As String = " DELETE FROM " & TableName & " WHERE [ParentID] = " & Parent
         InitDBSource(DBX)
         Try
             DBCommand(DBX, mStr)
 
         Catch ex As Exception
-            ' ReVal marks a failure here, so True turns into a False result.
-            ReVal = True
+            hasError = True
         End Try
         CloseDBSource(DBX)
-        If ReVal = True Then
+        If hasError = True Then
             Return False
 
         Else
@@ -463,11 +459,10 @@ Public Class DATA_FOLogKeyCard_CLS : Inherits BNHBaseDataClass
         If IsAccess = False Then
             Return False
         End If
-        Dim mStr As String = "DELETE FROM " & TDbl & " " & _
+        Dim mStr As String = "DELETE FROM " & TableName & " " & _
         "WHERE [ParentID] = " & Parent
         Dim DBA As Object = Nothing
-        Dim m = 0
-        InitDBSource(DBA, m)
+        InitDBSource(DBA, IsAccess)
         DBCommand(DBA, mStr)
         CloseDBSource(DBA)
         Return True

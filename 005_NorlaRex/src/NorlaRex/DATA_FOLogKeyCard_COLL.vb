@@ -80,23 +80,23 @@ Public Class DATA_FOLogKeyCard_COLL : Inherits BNHBaseDataClass
         mCol.Add(mObj.ID, mObj)
     End Sub
     ''' <summary>
-    ''' t picks the OleDb load, otherwise the SqlClient one. The item is added only when its load
-    ''' succeeds.
+    ''' IsAccess picks the OleDb load, otherwise the SqlClient one. The item is added only when its
+    ''' load succeeds.
     ''' </summary>
-    Private Function LoadItem(ByRef e As DATA_FOLogKeyCard_CLS, ByRef o As Object, ByRef t As Boolean) As Boolean
-        If t Then
-            If e.Load(t) Then
-                Add(e)
+    Private Function LoadItem(ByRef mObj As DATA_FOLogKeyCard_CLS, ByRef prg As Object, ByRef IsAccess As Boolean) As Boolean
+        If IsAccess Then
+            If mObj.Load(IsAccess) Then
+                Add(mObj)
                 Return True
             End If
-        ElseIf e.Load() Then
-            Add(e)
+        ElseIf mObj.Load() Then
+            Add(mObj)
             Return True
         End If
         Return False
     End Function
-    Private Function LoadItem(ByRef e As DATA_FOLogKeyCard_CLS, ByRef o As Object) As Boolean
-        Return LoadItem(e, o, False)
+    Private Function LoadItem(ByRef mObj As DATA_FOLogKeyCard_CLS, ByRef prg As Object) As Boolean
+        Return LoadItem(mObj, prg, False)
     End Function
     ''' <summary>
     ''' Load tất cả phụ thuộc lớp cha
@@ -105,7 +105,7 @@ Public Class DATA_FOLogKeyCard_COLL : Inherits BNHBaseDataClass
         Dim mStr As String
         ' The collection is cleared first, so a failed query leaves it empty.
         mCol.Clear()
-        mStr = "SELECT [ID] FROM " & TDbl & ""
+        mStr = "SELECT [ID] FROM " & TableName & ""
         Dim DBX As Object = Nothing
         Dim _Reader As SqlDataReader = Nothing
         Dim IDs As New List(Of Integer)
@@ -116,12 +116,12 @@ Public Class DATA_FOLogKeyCard_COLL : Inherits BNHBaseDataClass
             IDs.Add(CInt(_Reader(0)))
         End While
         CloseDBSource(DBX, _Reader)
-        Dim Dx As DATA_FOLogKeyCard_CLS
+        Dim mObj As DATA_FOLogKeyCard_CLS
         For Each itemID As Integer In IDs
-            Dx = New DATA_FOLogKeyCard_CLS()
-            Dx.ID = itemID
-            Dx.DBWork = DBWork
-            LoadItem(Dx, prg)
+            mObj = New DATA_FOLogKeyCard_CLS()
+            mObj.ID = itemID
+            mObj.DBWork = DBWork
+            LoadItem(mObj, prg)
         Next
         Return True
     End Function
@@ -130,21 +130,20 @@ Public Class DATA_FOLogKeyCard_COLL : Inherits BNHBaseDataClass
         Dim conn As OleDbConnection = Nothing
         If IsAccess = False Then Return False
         mCol.Clear()
-        mStr = "select * from " & TDbl & ""
-        Dim DBF As Object = Nothing
-        Dim R As New DATA_FOLogKeyCard_CLS
+        mStr = "select * from " & TableName & ""
+        Dim DBA As Object = Nothing
+        Dim mObj As New DATA_FOLogKeyCard_CLS
         Dim _Reader As OleDbDataReader = Nothing
-        Dim fW = 0
-        InitDBSource(DBF, fW)
-        BuildReader(DBF, mStr, _Reader, conn)
+        InitDBSource(DBA, IsAccess)
+        BuildReader(DBA, mStr, _Reader, conn)
         If Not _Reader Is Nothing Then
-            While R.Load(_Reader, True)
-                Add(R)
-                ' A fresh instance is needed per row. Reusing R would put the same object in the
-                ' list again and again.
-                R = New DATA_FOLogKeyCard_CLS
+            While mObj.Load(_Reader, True)
+                Add(mObj)
+                ' A fresh instance is needed per row. Reusing mObj would put the same object in
+                ' the list again and again.
+                mObj = New DATA_FOLogKeyCard_CLS
             End While
-            CloseDBSource(DBF, _Reader, conn)
+            CloseDBSource(DBA, _Reader, conn)
             Return True
 
         End If
@@ -169,7 +168,7 @@ Public Class DATA_FOLogKeyCard_COLL : Inherits BNHBaseDataClass
     Public Function LoadByParent(ByRef Parent As DATA_FOLogKeyCard_CLS.LockStatus, Optional ByRef prg As Object = Nothing) As Boolean
         Dim mStr As String
         mCol.Clear()
-        mStr = "SELECT [ID] FROM " & TDbl & " " & _
+        mStr = "SELECT [ID] FROM " & TableName & " " & _
                 "WHERE [ParentID]=" & Parent
         Dim DBX As Object = Nothing
         Dim _Reader As SqlDataReader = Nothing
@@ -181,12 +180,12 @@ Public Class DATA_FOLogKeyCard_COLL : Inherits BNHBaseDataClass
             IDs.Add(CInt(_Reader(0)))
         End While
         CloseDBSource(DBX, _Reader)
-        Dim T As DATA_FOLogKeyCard_CLS
+        Dim mObj As DATA_FOLogKeyCard_CLS
         For Each itemID As Integer In IDs
-            T = New DATA_FOLogKeyCard_CLS()
-            T.ID = itemID
-            T.DBWork = DBWork
-            LoadItem(T, prg)
+            mObj = New DATA_FOLogKeyCard_CLS()
+            mObj.ID = itemID
+            mObj.DBWork = DBWork
+            LoadItem(mObj, prg)
         Next
         Return True
     End Function
@@ -195,20 +194,19 @@ Public Class DATA_FOLogKeyCard_COLL : Inherits BNHBaseDataClass
         Dim conn As OleDbConnection = Nothing
         If IsAccess = False Then Return False
         mCol.Clear()
-        mStr = "Select * from " & TDbl & " " & _
+        mStr = "Select * from " & TableName & " " & _
                 "Where [ParentID]=" & Parent
-        Dim DBL As Object = Nothing
-        Dim m As New DATA_FOLogKeyCard_CLS
+        Dim DBA As Object = Nothing
+        Dim mObj As New DATA_FOLogKeyCard_CLS
         Dim _Reader As OleDbDataReader = Nothing
-        Dim Y = 0
-        InitDBSource(DBL, Y)
-        BuildReader(DBL, mStr, _Reader, conn)
+        InitDBSource(DBA, IsAccess)
+        BuildReader(DBA, mStr, _Reader, conn)
         If Not _Reader Is Nothing Then
-            While m.Load(_Reader, True)
-                Add(m)
-                m = New DATA_FOLogKeyCard_CLS
+            While mObj.Load(_Reader, True)
+                Add(mObj)
+                mObj = New DATA_FOLogKeyCard_CLS
             End While
-            CloseDBSource(DBL, _Reader, conn)
+            CloseDBSource(DBA, _Reader, conn)
             Return True
         End If
         Return False
@@ -271,11 +269,11 @@ Public Class DATA_FOLogKeyCard_COLL : Inherits BNHBaseDataClass
         mCol.Remove(Key)
     End Sub
     Public Sub New()
-        nClass(THqtMexx)
+        InitClass(KEY_CARD_LOG_TABLE)
         mCol = New SortedList()
     End Sub
     Public Sub New(ByVal Table As String)
-        mClass(Table)
+        InitClass(Table)
         mCol = New SortedList()
     End Sub
 #End Region

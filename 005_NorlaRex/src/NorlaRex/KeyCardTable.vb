@@ -3,6 +3,6 @@ Namespace NorlaRex
 ''' The key-card log table that both key-card classes start on.
 ''' </summary>
 Friend Module KeyCardTable
-    Friend Const THqtMexx As String = "DATA_FOLogKeyCard"
+    Friend Const KEY_CARD_LOG_TABLE As String = "DATA_FOLogKeyCard"
 End Module
 End Namespace
