@@ -22,8 +22,8 @@ Public Class BNHDefineApps
     Public Const SOLVIZA_DEF_LOCAL_COUNTRY2 As String = "VNM"
     Public Const BNH_ERR_GENERAL As Integer = -1
     ''' <summary>
-    ''' This has the same value as PRIRELORDefineBaseFunction.BNH_MIN_DATE and as its date-parse
-    ''' fallback, so keep all three in step.
+    ''' This has the same value as PRIRELORDefineBaseFunction.BNH_MIN_DATE, its date-parse
+    ''' fallback, so keep the two in step.
     ''' </summary>
     Public Const BNH_MIN_DATE As Date = #1/1/1900#
     Public Const BNH_MAX_DATE As Date = #1/1/2070#
@@ -90,10 +90,10 @@ Public Class BNHDefineApps
     ''' </summary>
     Public Shared Function ReadRegistryKeyLangauge() As String
         Try
-            Dim hklm As RegistryKey = Registry.CurrentUser
-            hklm = hklm.OpenSubKey("Software\\ZennoLix\\FOManagment\\UILanguage")
-            Dim value As Object = hklm.GetValue("UILanguage")
-            hklm.Close()
+            Dim hkcu As RegistryKey = Registry.CurrentUser
+            hkcu = hkcu.OpenSubKey("Software\\ZennoLix\\FOManagment\\UILanguage")
+            Dim value As Object = hkcu.GetValue("UILanguage")
+            hkcu.Close()
             Return value.ToString
         Catch
             Return Nothing

@@ -14,10 +14,9 @@ Public Class PRIRELORDefineBaseFunction
             Dim sYear As String = sFrom.Substring(0, 4)
             Dim sMonth As String = sFrom.Substring(5, 2)
             Dim sDay As String = sFrom.Substring(8, 2)
-            Dim MyDate As New Date(CInt(sYear), CInt(sMonth), CInt(sDay))
-            Return MyDate
+            Return New Date(CInt(sYear), CInt(sMonth), CInt(sDay))
         Catch ex As Exception
-            Return #1/1/1900#
+            Return BNH_MIN_DATE
         End Try
     End Function
 
@@ -79,8 +78,7 @@ Public Class PRIRELORDefineBaseFunction
                 comTmp.CommandType = CommandType.Text
                 Dim myVal As Object = comTmp.ExecuteScalar
                 If Not IsDBNull(myVal) Then
-                    Dim myGuid As Guid = CType(myVal, Guid)
-                    Return myGuid
+                    Return myVal
                 End If
                 Return Guid.Empty
             Catch ex As Exception
