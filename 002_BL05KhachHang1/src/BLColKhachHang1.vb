@@ -311,10 +311,8 @@ Public Class BLColKhachHang1
         Dim mCmd As New SqlClient.SqlCommand
         Dim mRow As Object
         Dim mRd As SqlClient.SqlDataReader
-        ' This local ArrayList hides the mCol field, so inside this method mCol holds raw rows,
-        ' while Add below still writes to the field's SortedList. Renaming either one changes
-        ' which collection is filled.
-        Dim mCol As New ArrayList
+        ' mRows holds the raw rows, while Add below writes to the mCol field's SortedList.
+        Dim mRows As New ArrayList
         Dim mObj As BLKhachHang1
         Dim bAllRead As Boolean = True
         Try
@@ -333,18 +331,18 @@ Public Class BLColKhachHang1
             Do While mRd.Read
                 Dim Target(mRd.FieldCount - 1) As Object
                 mRd.GetValues(Target)
-                mCol.Add(Target)
+                mRows.Add(Target)
             Loop
             mRd.Close()
             ' prg is late bound, so it must expose Maximum and Value, as a ProgressBar does. It is
             ' reset to 0 when loading finishes.
             If Not (prg Is Nothing) Then
-                prg.Maximum = mCol.Count
+                prg.Maximum = mRows.Count
                 prg.Value = 0
             End If
             ' Loaded records are added to any that are already held; nothing is cleared first. A
             ' record whose key is already present is reported and skipped.
-            For Each mRow In mCol
+            For Each mRow In mRows
                 ' After GetObject's error message the half-filled record is left out, the other
                 ' rows still load, and the result is False.
                 If GetObject(mObj, mRow) Then
@@ -372,7 +370,7 @@ Public Class BLColKhachHang1
         Dim mCmd As New SqlClient.SqlCommand
         Dim mRow As Object
         Dim mRd As SqlClient.SqlDataReader
-        Dim mCol As New ArrayList
+        Dim mRows As New ArrayList
         Dim mObj As BLKhachHang1
         Dim bAllRead As Boolean = True
         Try
@@ -386,14 +384,14 @@ Public Class BLColKhachHang1
             Do While mRd.Read
                 Dim Target(mRd.FieldCount - 1) As Object
                 mRd.GetValues(Target)
-                mCol.Add(Target)
+                mRows.Add(Target)
             Loop
             mRd.Close()
             If Not (prg Is Nothing) Then
-                prg.Maximum = mCol.Count
+                prg.Maximum = mRows.Count
                 prg.Value = 0
             End If
-            For Each mRow In mCol
+            For Each mRow In mRows
                 If GetObject(mObj, mRow) Then
                     Add(mObj)
                 Else
@@ -419,7 +417,7 @@ Public Class BLColKhachHang1
         Dim mCmd As New SqlClient.SqlCommand
         Dim mRow As Object
         Dim mRd As SqlClient.SqlDataReader
-        Dim mCol As New ArrayList
+        Dim mRows As New ArrayList
         Dim mObj As BLKhachHang1
         Dim bAllRead As Boolean = True
         Try
@@ -433,14 +431,14 @@ Public Class BLColKhachHang1
             Do While mRd.Read
                 Dim Target(mRd.FieldCount - 1) As Object
                 mRd.GetValues(Target)
-                mCol.Add(Target)
+                mRows.Add(Target)
             Loop
             mRd.Close()
             If Not (prg Is Nothing) Then
-                prg.Maximum = mCol.Count
+                prg.Maximum = mRows.Count
                 prg.Value = 0
             End If
-            For Each mRow In mCol
+            For Each mRow In mRows
                 If GetObject(mObj, mRow) Then
                     Add(mObj)
                 Else
@@ -739,7 +737,7 @@ Public Class BLColKhachHang1
         Dim mCmd As New SqlClient.SqlCommand
         Dim mRow As Object
         Dim mRd As SqlClient.SqlDataReader
-        Dim mCol As New ArrayList
+        Dim mRows As New ArrayList
         Dim mObj As BLKhachHang1
         Dim bAllRead As Boolean = True
         Try
@@ -753,14 +751,14 @@ Public Class BLColKhachHang1
             Do While mRd.Read
                 Dim Target(mRd.FieldCount - 1) As Object
                 mRd.GetValues(Target)
-                mCol.Add(Target)
+                mRows.Add(Target)
             Loop
             mRd.Close()
             If Not (prg Is Nothing) Then
-                prg.Maximum = mCol.Count
+                prg.Maximum = mRows.Count
                 prg.Value = 0
             End If
-            For Each mRow In mCol
+            For Each mRow In mRows
                 If GetObject(mObj, mRow) Then
                     Add(mObj)
                 Else
@@ -785,7 +783,7 @@ Public Class BLColKhachHang1
         Dim mCmd As New SqlClient.SqlCommand
         Dim mRow As Object
         Dim mRd As SqlClient.SqlDataReader
-        Dim mCol As New ArrayList
+        Dim mRows As New ArrayList
         Dim mObj As BLKhachHang1
         Dim bAllRead As Boolean = True
         Try
@@ -801,14 +799,14 @@ Public Class BLColKhachHang1
             Do While mRd.Read
                 Dim Target(mRd.FieldCount - 1) As Object
                 mRd.GetValues(Target)
-                mCol.Add(Target)
+                mRows.Add(Target)
             Loop
             mRd.Close()
             If Not (prg Is Nothing) Then
-                prg.Maximum = mCol.Count
+                prg.Maximum = mRows.Count
                 prg.Value = 0
             End If
-            For Each mRow In mCol
+            For Each mRow In mRows
                 If GetObject2(mObj, mRow) Then
                     Add(mObj)
                 Else

@@ -1310,7 +1310,6 @@ Public Class BLKhachHang1
     Public Overloads Overrides Function Delete() As Boolean
         Dim cmdTmp As New SqlClient.SqlCommand
         If mvarID = 0 Then Return True
-        cmdTmp = New SqlClient.SqlCommand
         cmdTmp.CommandText = TableName & "_Delete"
         cmdTmp.Connection = DBWork
         cmdTmp.CommandType = CommandType.StoredProcedure
@@ -1329,7 +1328,6 @@ Public Class BLKhachHang1
     Public Overloads Overrides Function Delete(ByRef IsAccess As Boolean) As Boolean
         Dim cmdTmp As New OleDb.OleDbCommand
         If mvarID = 0 Then Return True
-        cmdTmp = New OleDb.OleDbCommand
 
         cmdTmp.CommandText = TableName & "_Delete"
         cmdTmp.Connection = ACCWork
@@ -1351,7 +1349,6 @@ Public Class BLKhachHang1
     Public Overloads Function DeleteByParent() As Boolean
         Dim cmdTmp As New SqlClient.SqlCommand
         If mvarID = 0 Then Return True
-        cmdTmp = New SqlClient.SqlCommand
         cmdTmp.CommandText = TableName & "_Delete_ByParent"
         cmdTmp.Connection = DBWork
         cmdTmp.CommandType = CommandType.StoredProcedure
@@ -1371,7 +1368,6 @@ Public Class BLKhachHang1
     Public Overloads Function DeleteByParent(ByRef IsAccess As Boolean) As Boolean
         Dim cmdTmp As New OleDb.OleDbCommand
         If mvarID = 0 Then Return True
-        cmdTmp = New OleDb.OleDbCommand
 
         cmdTmp.CommandText = TableName & "_Delete_ByParent"
         cmdTmp.Connection = ACCWork

@@ -190,7 +190,7 @@ Friend Class frmKhachHang1
 
     Private Sub txtMa_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtMa.TextChanged, txtTen.TextChanged, txtDiaChiText.TextChanged, txtDienThoai.TextChanged, txtFax.TextChanged, txtTaiKhoan.TextChanged, txtMaSoThue.TextChanged, txtKeToanTruong.TextChanged, txtNguoiGiaoDich.TextChanged, txtWebSite.TextChanged, txtEmail.TextChanged, txtGhiChu.TextChanged, txtGiamDoc.TextChanged, txtSalesID.TextChanged, txtAccCode.TextChanged
         ' txt_KeyChange handles most of the same boxes and can enable OK on its own.
-        If txtTen.Text.ToString.Trim <> "" Then
+        If txtTen.Text.Trim <> "" Then
             cmdOk.Enabled = True
         End If
     End Sub
@@ -310,19 +310,19 @@ Friend Class frmKhachHang1
                 ' the combos as they were.
                 Try
                     If mvarObjCurrent.RateCode > 0 Then
-                        Dim objRateCost As New BFORateCode_A
-                        objRateCost.DBWork = mvarObjCurrent.DBWork
-                        objRateCost.ID = mvarObjCurrent.RateCode
-                        objRateCost.Load()
-                        cboRateCode.SelectedIndex = cboRateCode.FindStringExact(objRateCost.Ten)
+                        Dim objRateCode As New BFORateCode_A
+                        objRateCode.DBWork = mvarObjCurrent.DBWork
+                        objRateCode.ID = mvarObjCurrent.RateCode
+                        objRateCode.Load()
+                        cboRateCode.SelectedIndex = cboRateCode.FindStringExact(objRateCode.Ten)
                     End If
 
                     If mvarObjCurrent.RateCode2 > 0 Then
-                        Dim objRateCost As New BFORateCode_A
-                        objRateCost.DBWork = mvarObjCurrent.DBWork
-                        objRateCost.ID = mvarObjCurrent.RateCode2
-                        objRateCost.Load()
-                        cboRateCode2.SelectedIndex = cboRateCode2.FindStringExact(objRateCost.Ten)
+                        Dim objRateCode As New BFORateCode_A
+                        objRateCode.DBWork = mvarObjCurrent.DBWork
+                        objRateCode.ID = mvarObjCurrent.RateCode2
+                        objRateCode.Load()
+                        cboRateCode2.SelectedIndex = cboRateCode2.FindStringExact(objRateCode.Ten)
                     End If
                 Catch ex As Exception
 

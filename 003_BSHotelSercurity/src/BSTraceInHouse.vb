@@ -625,7 +625,6 @@ Public Class BSTraceInHouse
             ' copied into mvarID after the call.
             myCommand.Parameters("@mvarID").Direction = ParameterDirection.Output
         Else
-            Dim myUpdate As Boolean = True
             myCommand.Parameters.AddWithValue("@mvarID", mvarID)
             myCommand.CommandText = TableName & "_Update"
         End If
@@ -777,7 +776,6 @@ Public Class BSTraceInHouse
             Delete = True
             Exit Function
         End If
-        myCommand = New SqlCommand
         myCommand.CommandText = TableName & "_Delete"
         myCommand.Connection = DBWork
         myCommand.CommandType = CommandType.StoredProcedure
@@ -799,7 +797,6 @@ Public Class BSTraceInHouse
             Delete = True
             Exit Function
         End If
-        myCommand = New OleDb.OleDbCommand
         myCommand.CommandText = TableName & "_Delete"
         myCommand.Connection = ACCWork
         myCommand.CommandType = CommandType.StoredProcedure
@@ -823,7 +820,6 @@ Public Class BSTraceInHouse
             DeleteByParent = True
             Exit Function
         End If
-        myCommand = New SqlCommand
         myCommand.CommandText = TableName & "_Delete_ByParent"
         myCommand.Connection = DBWork
         myCommand.CommandType = CommandType.StoredProcedure
@@ -845,7 +841,6 @@ Public Class BSTraceInHouse
             DeleteByParent = True
             Exit Function
         End If
-        myCommand = New OleDb.OleDbCommand
         myCommand.CommandText = TableName & "_Delete_ByParent"
         myCommand.Connection = ACCWork
         myCommand.CommandType = CommandType.StoredProcedure
